@@ -99,7 +99,7 @@ Public Class Form1
             End If
             Dim setup As Boolean = My.Computer.FileSystem.FileExists("update.zip")
             If setup = True Then
-                Kill("Update.zip")
+                Kill("update.zip")
             End If
         Catch ex As Exception
             'Error message if checking files fail
