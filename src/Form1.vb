@@ -58,6 +58,7 @@ Public Class Form1
             End Using
             loReq = Nothing 'Clear webrequest after data aquisition
         Catch leErr
+            Throw
         End Try
         WebReqest = lol
 
@@ -66,7 +67,7 @@ Public Class Form1
 
     'Finished background worker
     Private Sub CheckVersion_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles CheckVersion.RunWorkerCompleted
-        If NeedsUpdate = 1 Then
+        If NeedsUpdate = 1 Or ErrorFound = 1 Then
             C1.CheckState = CheckState.Checked
             If ErrorFound = 0 Then
                 CheckFile.RunWorkerAsync()
@@ -92,10 +93,6 @@ Public Class Form1
             Dim users As Boolean = My.Computer.FileSystem.FileExists("Online update.exe")
             If users = True Then
                 Kill("Online update.exe")
-            End If
-            Dim copy As Boolean = My.Computer.FileSystem.FileExists("Populous Value Studio 2012.exe")
-            If copy = True Then
-                Kill("Populous Value Studio 2012.exe")
             End If
             Dim setup As Boolean = My.Computer.FileSystem.FileExists("update.zip")
             If setup = True Then
@@ -186,6 +183,10 @@ Public Class Form1
 
     'Create background worker
     Private Sub Install_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles Install.DoWork
+        Dim copy As Boolean = My.Computer.FileSystem.FileExists("Populous Value Studio 2012.exe")
+        If copy = True Then
+            Kill("Populous Value Studio 2012.exe")
+        End If
         Dim fastzips As New ICSharpCode.SharpZipLib.Zip.FastZip()
         fastzips.ExtractZip("update.zip", Application.StartupPath, "")
     End Sub
@@ -204,6 +205,12 @@ Public Class Form1
     Private Sub Install_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles Install.RunWorkerCompleted
         Kill("update.zip")
         C4.CheckState = CheckState.Checked
+        If e.Error IsNot Nothing Then
+            MsgBox("Installing Update Failed! Message: " & e.Error.Message, MsgBoxStyle.Critical)
+            Timeout.Start()
+            C4.CheckState = CheckState.Indeterminate
+            Exit Sub
+        End If
         C5.CheckState = CheckState.Indeterminate
         CheckCRC32.RunWorkerAsync()
     End Sub
