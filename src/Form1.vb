@@ -26,7 +26,7 @@ Public Class Form1
             'Compare the versions.
             If version = ver Then
                 'No update if versions match.
-                Shell("Populous Value Studio 2012.exe", 2)
+                Shell("Populous Value Studio 2012.exe", AppWinStyle.MinimizedFocus)
                 End
             Else
                 'if versions dont match, run update
@@ -194,7 +194,7 @@ Public Class Form1
     Private Sub CheckCRC32_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles CheckCRC32.RunWorkerCompleted
         Dim Users As Boolean = My.Computer.FileSystem.FileExists("Populous Value Studio 2012.exe")
         If Users Then
-            Shell("Populous Value Studio 2012.exe", 2)
+            Shell("Populous Value Studio 2012.exe", AppWinStyle.MinimizedFocus)
             End
         Else
             Timeout.Start()
