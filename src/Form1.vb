@@ -39,7 +39,7 @@ Public Class Form1
         End Try
     End Sub
 
-    Dim lol = Nothing
+    Dim ResponseText = Nothing
     Function WebReqest(ByVal URL) As String 'Sends and recives Web Request
         Dim loReq As HttpWebRequest
         Dim loResp As HttpWebResponse
@@ -54,13 +54,13 @@ Public Class Form1
                 loResp = loWebResp
                 loStrm = loResp.GetResponseStream ' get the stream of data
                 loSRdr = New IO.StreamReader(loStrm) ' load the stream into the reader
-                lol = loSRdr.ReadToEnd 'read the webresponse
+                ResponseText = loSRdr.ReadToEnd 'read the webresponse
             End Using
             loReq = Nothing 'Clear webrequest after data aquisition
         Catch leErr
             Throw
         End Try
-        WebReqest = lol
+        WebReqest = ResponseText
 
     End Function
 
