@@ -30,7 +30,7 @@ Partial Class Form1
         Me.C4 = New System.Windows.Forms.CheckBox()
         Me.CheckVersion = New System.ComponentModel.BackgroundWorker()
         Me.CheckFile = New System.ComponentModel.BackgroundWorker()
-        Me.CheckCRC32 = New System.ComponentModel.BackgroundWorker()
+        Me.CheckSize = New System.ComponentModel.BackgroundWorker()
         Me.Install = New System.ComponentModel.BackgroundWorker()
         Me.C3 = New System.Windows.Forms.CheckBox()
         Me.Downloading = New System.ComponentModel.BackgroundWorker()
@@ -107,7 +107,7 @@ Partial Class Form1
         'CheckFile
         '
         '
-        'CheckCRC32
+        'CheckSize
         '
         '
         'Install
@@ -171,7 +171,7 @@ Partial Class Form1
     Friend WithEvents C4 As System.Windows.Forms.CheckBox
     Friend WithEvents CheckVersion As System.ComponentModel.BackgroundWorker
     Friend WithEvents CheckFile As System.ComponentModel.BackgroundWorker
-    Friend WithEvents CheckCRC32 As System.ComponentModel.BackgroundWorker
+    Friend WithEvents CheckSize As System.ComponentModel.BackgroundWorker
     Friend WithEvents Install As System.ComponentModel.BackgroundWorker
     Friend WithEvents C3 As System.Windows.Forms.CheckBox
     Friend WithEvents Downloading As System.ComponentModel.BackgroundWorker

@@ -164,7 +164,7 @@ Public Class Form1
     End Function
 
     'Create background worker
-    Private Sub CheckCRC32_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles CheckCRC32.DoWork
+    Private Sub CheckSize_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles CheckSize.DoWork
         Dim Users As Boolean = My.Computer.FileSystem.FileExists("Populous Value Studio 2012.exe")
         If Users Then
 
@@ -191,7 +191,7 @@ Public Class Form1
         fastzips.ExtractZip("update.zip", Application.StartupPath, "")
     End Sub
 
-    Private Sub CheckCRC32_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles CheckCRC32.RunWorkerCompleted
+    Private Sub CheckSize_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles CheckSize.RunWorkerCompleted
         Dim Users As Boolean = My.Computer.FileSystem.FileExists("Populous Value Studio 2012.exe")
         If Users Then
             Shell("Populous Value Studio 2012.exe", AppWinStyle.MinimizedFocus)
@@ -212,7 +212,7 @@ Public Class Form1
             Exit Sub
         End If
         C5.CheckState = CheckState.Indeterminate
-        CheckCRC32.RunWorkerAsync()
+        CheckSize.RunWorkerAsync()
     End Sub
 
 End Class
