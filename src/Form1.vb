@@ -86,16 +86,13 @@ Public Class Form1
     'Create background worker
     Private Sub CheckFile_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles CheckFile.DoWork
         Try
-            Dim online As Boolean = My.Computer.FileSystem.FileExists("Online old.exe")
-            If online = True Then
+            If My.Computer.FileSystem.FileExists("Online old.exe") Then
                 Kill("Online old.exe")
             End If
-            Dim users As Boolean = My.Computer.FileSystem.FileExists("Online update.exe")
-            If users = True Then
+            If My.Computer.FileSystem.FileExists("Online update.exe") Then
                 Kill("Online update.exe")
             End If
-            Dim setup As Boolean = My.Computer.FileSystem.FileExists("update.zip")
-            If setup = True Then
+            If My.Computer.FileSystem.FileExists("update.zip") Then
                 Kill("update.zip")
             End If
         Catch ex As Exception
@@ -165,8 +162,7 @@ Public Class Form1
 
     'Create background worker
     Private Sub CheckSize_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles CheckSize.DoWork
-        Dim Users As Boolean = My.Computer.FileSystem.FileExists("Populous Value Studio 2012.exe")
-        If Users Then
+        If My.Computer.FileSystem.FileExists("Populous Value Studio 2012.exe") Then
 
             Dim textval As Double
 
@@ -183,8 +179,7 @@ Public Class Form1
 
     'Create background worker
     Private Sub Install_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles Install.DoWork
-        Dim copy As Boolean = My.Computer.FileSystem.FileExists("Populous Value Studio 2012.exe")
-        If copy = True Then
+        If My.Computer.FileSystem.FileExists("Populous Value Studio 2012.exe") Then
             Kill("Populous Value Studio 2012.exe")
         End If
         Dim fastzips As New ICSharpCode.SharpZipLib.Zip.FastZip()
@@ -192,8 +187,7 @@ Public Class Form1
     End Sub
 
     Private Sub CheckSize_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles CheckSize.RunWorkerCompleted
-        Dim Users As Boolean = My.Computer.FileSystem.FileExists("Populous Value Studio 2012.exe")
-        If Users Then
+        If My.Computer.FileSystem.FileExists("Populous Value Studio 2012.exe") Then
             Shell("Populous Value Studio 2012.exe", AppWinStyle.MinimizedFocus)
             End
         Else
