@@ -164,12 +164,12 @@ Public Class Form1
     Private Sub CheckSize_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles CheckSize.DoWork
         If My.Computer.FileSystem.FileExists("Populous Value Studio 2012.exe") Then
 
-            Dim textval As Double
+            Dim kilobytes As Double
 
-            Dim users2 As System.IO.FileInfo = My.Computer.FileSystem.GetFileInfo("Populous Value Studio 2012.exe")
-            textval = (users2.Length / 1024)
+            Dim program As System.IO.FileInfo = My.Computer.FileSystem.GetFileInfo("Populous Value Studio 2012.exe")
+            kilobytes = (program.Length / 1024)
 
-            If textval < 400 Then
+            If kilobytes < 400 Then
                 MsgBox("Size incorrect, Update may have failed.", MsgBoxStyle.Exclamation)
             End If
         Else
